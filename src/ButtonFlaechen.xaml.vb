@@ -646,7 +646,7 @@ Partial Public Class ButtonFlaechen
 
                     Case 3
                         Try
-                            If pict3.Tag = 1 Then
+                            If pict3.Tag = 3 Then
                                 RemoveHandler pict3.MouseDown, AddressOf EllipseButton_MouseUp
                                 xcanvas.Children.Remove(pict3)
                                 pict3 = New AnimatedGIFControl
@@ -674,8 +674,7 @@ Partial Public Class ButtonFlaechen
 
                     Case 4
                         Try
-                            If pict4.Tag = 1 Then
-                                'The black picture background is the image from picturebutton1. Try to remove
+                            If pict4.Tag = 4 Then
                                 RemoveHandler pict4.MouseDown, AddressOf EllipseButton_MouseUp
                                 xcanvas.Children.Remove(pict4)
                                 pict4 = New AnimatedGIFControl

@@ -96,6 +96,171 @@ Public Class GameFileSettings
     End Sub
 
     ''' <summary>
+    ''' Every structure starts at the values its own New gives, so a key missing from the file
+    ''' keeps its default.
+    ''' </summary>
+    Public Sub New(ByVal filename As String)
+        Thisfilepath = filename
+        GameSet = New myset("")
+        GameKette = New myKette("")
+        GameLook = New mylook("")
+        GameColors = New myColors("")
+        GameHi = New myHi("")
+        GameTexte.info = "" : GameTexte.titel = "" : GameTexte.schriftName = ""
+        GameTexte.text1 = "" : GameTexte.text2 = "" : GameTexte.text3 = "" : GameTexte.text4 = ""
+        GameTexte.image1.d_name = "" : GameTexte.image2.d_name = "" : GameTexte.image3.d_name = "" : GameTexte.image4.d_name = ""
+        Loben = New List(Of mylob)
+        LobenWav = New List(Of mylobwav)
+        Logos = New List(Of myimages)
+        importini(filename)
+    End Sub
+
+    ''' <summary>
+    ''' Reads the game file as StarterFileSettings reads the starter file: a [section] per
+    ''' structure, key=value with the field name in lower case, booleans true/false, colours in hex
+    ''' without "#". Returns False, after a message box, if the file is missing or a value does not
+    ''' convert.
+    ''' </summary>
+    Private Function importini(ByVal filename As String) As Boolean
+        Dim templine() As String
+        Dim xlevel As String = ""
+        Dim myimage As myimages
+        Dim position_tmp_init As New Point(400, 10)
+        Dim size_tmp_init As New Size(260, 120)
+        Try
+            If Not System.IO.File.Exists(filename) Then
+                MsgBox(filename & " Nicht gefunden")
+                Return False
+            End If
+            For Each slane As String In System.IO.File.ReadAllLines(filename, System.Text.Encoding.Default)
+                If slane.Contains("[") Then
+                    xlevel = slane.ToLower.Replace("[", "").Replace("]", "").Trim
+                End If
+                If slane.Contains("=") Then
+                    templine = Split(slane, "=")
+                    Dim key As String = templine(0).Trim.ToLower
+                    Dim wert As String = templine(1).Trim
+                    Dim ja As Boolean = (wert.ToLower = "true")
+                    Select Case xlevel & "." & key
+                        Case "key.www1541@", "key.@" : d_www1541_key = Val(wert)
+                        Case "init.titel" : titel_init = wert
+                        Case "init.fensterbreite" : d_FensterSize_init.Width = CInt(Val(wert))
+                        Case "init.fensterhoehe" : d_FensterSize_init.Height = CInt(Val(wert))
+                        Case "init.hintergrundfarbe"
+                            d_HintergrundFarbe_init = ColorTranslator.FromHtml("#" & wert)
+                            d_HintergrundFarbe_ende = d_HintergrundFarbe_init
+                        Case "init.hintergrundfarbeverlauf" : d_HintergrundFarbe_ende = ColorTranslator.FromHtml("#" & wert)
+                        Case "init.logoname"
+                            myimage = New myimages : myimage.d_name = wert
+                            position_tmp_init = New Point(400, 10)
+                            size_tmp_init = New Size(260, 120)
+                        Case "init.logox" : position_tmp_init.X = CInt(Val(wert))
+                        Case "init.logoy" : position_tmp_init.Y = CInt(Val(wert))
+                        Case "init.logob" : size_tmp_init.Width = CInt(Val(wert))
+                        Case "init.logoh"
+                            size_tmp_init.Height = CInt(Val(wert))
+                            myimage.d_pos1 = position_tmp_init
+                            myimage.d_size1 = size_tmp_init
+                            Logos.Add(myimage)
+                        Case "set.wave1" : GameSet.wave1 = wert
+                        Case "set.wave2" : GameSet.wave2 = wert
+                        Case "set.wave3" : GameSet.wave3 = wert
+                        Case "set.wave4" : GameSet.wave4 = wert
+                        Case "set.bnochmalerlaubt" : GameSet.bnochmalerlaubt = ja
+                        Case "set.bfullscreen" : GameSet.bfullscreen = ja
+                        Case "set.nextbuttons" : GameSet.NextButtons = ja
+                        Case "set.startdelay" : GameSet.StartDelay = CLng(Val(wert))
+                        Case "set.smile1" : GameSet.smile1 = wert
+                        Case "set.smile2" : GameSet.smile2 = wert
+                        Case "set.signal1" : GameSet.signal1 = wert
+                        Case "set.signal2" : GameSet.signal2 = wert
+                        Case "set.stille" : GameSet.stille = CInt(Val(wert))
+                        Case "set.decstille" : GameSet.decstille = CInt(Val(wert))
+                        Case "set.zwischenwarten" : GameSet.ZwischenWarten = CInt(Val(wert))
+                        Case "set.wartenvorloben" : GameSet.WartenVorLoben = CInt(Val(wert))
+                        Case "set.anzahl" : GameSet.anzahl = CInt(Val(wert))
+                        Case "set.bvideoreize" : GameSet.bvideoreize = ja
+                        Case "set.bclever" : GameSet.bclever = ja
+                        Case "set.startanzahl" : GameSet.startanzahl = CInt(Val(wert))
+                        Case "set.bsteigern" : GameSet.bsteigern = ja
+                        Case "set.bshowrichtig" : GameSet.bshowrichtig = ja
+                        Case "set.bshowfalsch" : GameSet.bshowfalsch = ja
+                        Case "set.bshowlob" : GameSet.bshowlob = ja
+                        Case "set.bverbietedoppel" : GameSet.bVerbieteDoppel = ja
+                        Case "set.bantwortplay" : GameSet.bAntwortPlay = ja
+                        Case "set.bklassisch" : GameSet.bklassisch = ja
+                        Case "set.brichtigwar" : GameSet.brichtigwar = ja
+                        Case "set.bwiederholebeifalsch" : GameSet.bwiederholeBeifalsch = ja
+                        Case "texte.info" : GameTexte.info = wert
+                        Case "texte.titel" : GameTexte.titel = wert
+                        Case "texte.text1" : GameTexte.text1 = wert
+                        Case "texte.text2" : GameTexte.text2 = wert
+                        Case "texte.text3" : GameTexte.text3 = wert
+                        Case "texte.text4" : GameTexte.text4 = wert
+                        Case "texte.farbe" : GameTexte.farbe = ColorTranslator.FromHtml("#" & wert)
+                        Case "texte.image1" : GameTexte.image1.d_name = wert
+                        Case "texte.image2" : GameTexte.image2.d_name = wert
+                        Case "texte.image3" : GameTexte.image3.d_name = wert
+                        Case "texte.image4" : GameTexte.image4.d_name = wert
+                        Case "texte.imagezoom" : GameTexte.imagezoom = CInt(Val(wert))
+                        Case "texte.imageanimmodus" : GameTexte.ImageAnimModus = CInt(Val(wert))
+                        Case "texte.imageanimloop" : GameTexte.ImageAnimLoop = CInt(Val(wert))
+                        Case "texte.image1xoffset" : GameTexte.Image1XOffset = CInt(Val(wert))
+                        Case "texte.image1yoffset" : GameTexte.Image1YOffset = CInt(Val(wert))
+                        Case "texte.image2xoffset" : GameTexte.Image2XOffset = CInt(Val(wert))
+                        Case "texte.image2yoffset" : GameTexte.Image2YOffset = CInt(Val(wert))
+                        Case "texte.image3xoffset" : GameTexte.Image3XOffset = CInt(Val(wert))
+                        Case "texte.image3yoffset" : GameTexte.Image3YOffset = CInt(Val(wert))
+                        Case "texte.image4xoffset" : GameTexte.Image4XOffset = CInt(Val(wert))
+                        Case "texte.image4yoffset" : GameTexte.Image4YOffset = CInt(Val(wert))
+                        Case "texte.imagetransparentcolor" : GameTexte.ImageTransparentColor = ColorTranslator.FromHtml("#" & wert)
+                        Case "texte.schriftfakt" : GameTexte.schriftfakt = CInt(Val(wert))
+                        Case "texte.schriftname" : GameTexte.schriftName = wert
+                        Case "texte.schrifttyp" : GameTexte.schriftTyp = CInt(Val(wert))
+                        Case "texte.schriftcolor" : GameTexte.schriftColor = ColorTranslator.FromHtml("#" & wert)
+                        Case "texte.textbackgroundmodus" : GameTexte.TextBackgroundModus = CInt(Val(wert))
+                        Case "kette.anzsiege" : GameKette.AnzSiege = CInt(Val(wert))
+                        Case "kette.nextsnx" : GameKette.nextsnx = wert
+                        Case "kette.anzfalsch" : GameKette.AnzFalsch = CInt(Val(wert))
+                        Case "kette.prevsnx" : GameKette.prevsnx = wert
+                        Case "kette.nochnichtwiederholt" : GameKette.NochNichtWiederholt = ja
+                        Case "look.name" : GameLook.Name = wert
+                        Case "look.punkteradius1" : GameLook.punkteradius1 = CInt(Val(wert))
+                        Case "look.punkteradius2" : GameLook.punkteradius2 = CInt(Val(wert))
+                        ' dunkel1 to dunkel4 and hell1 to hell4 set the colours of buttons 1 to 4.
+                        Case "colors.dunkel1", "colors.dunkel2", "colors.dunkel3", "colors.dunkel4"
+                            GameColors.Dunkel(CInt(Val(Right(key, 1)))) = ColorTranslator.FromHtml("#" & wert)
+                        Case "colors.hell1", "colors.hell2", "colors.hell3", "colors.hell4"
+                            GameColors.hell(CInt(Val(Right(key, 1)))) = ColorTranslator.FromHtml("#" & wert)
+                        Case "hi.name" : GameHi.Name = wert
+                        Case "hi.anzahl" : GameHi.Anzahl = CInt(Val(wert))
+                        ' Each praise text and praise sound is added in the order of the file.
+                        Case "loben.text"
+                            Dim lob As New mylob(Nothing)
+                            lob.text = wert
+                            Loben.Add(lob)
+                        Case "lobenwav.sound"
+                            Dim lobwav As New mylobwav(Nothing)
+                            lobwav.sound = wert
+                            LobenWav.Add(lobwav)
+                        Case Else
+                            IniFileMessage(xlevel, templine(0).Trim)
+                    End Select
+                End If
+            Next
+            Return True
+        Catch ex As Exception
+            If templine Is Nothing Then
+                MsgBox("Fehler in File " & filename & " Abschnitt " & xlevel & ". " & ex.Message)
+            Else
+                MsgBox("Fehler in File " & filename & " Abschnitt " & xlevel & " Parameter " & templine(0).Trim.ToLower & ". Wert " & _
+                        templine(1).Trim.ToLower & " nicht im Bereich oder nicht gültig. " & ex.Message)
+            End If
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Button sounds 1 to GameSet.anzahl are required: a missing or failing file shows a message
     ''' and returns False at once. The two signal sounds are optional and only reported.
     ''' </summary>

@@ -100,6 +100,8 @@ Public Class StartGame
         InitialiseButtons()
         SetNextButton()
         Sethandler(True)
+        ' mytimer plays the sounds that playgame and the answers queue in PlaysoundInBackground.
+        Button3_Click(Me, EventArgs.Empty)
         ' The first sequence starts StartDelay ms after Load through the tick, so the window is
         ' shown before anything plays.
         SpielStarten = True
@@ -218,6 +220,9 @@ Public Class StartGame
     ''' Helper.isadmin with a target. pic_playadmin appears with either target.
     ''' </summary>
     Private Function SetNextButton()
+        ' ImmerKlassisch, set by the mode buttons, makes every game that loads play classic.
+        If My.Settings.ImmerKlassisch Then GameSettings.GameSet.bklassisch = True
+        pic_repea.Visible = GameSettings.GameSet.bnochmalerlaubt
         If GameSettings.GameSet.bsteigern = True Then
             If GameSettings.GameSet.bklassisch = True Then
                 pic_neuartig.Visible = False
@@ -271,6 +276,63 @@ Public Class StartGame
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
+
+    ''' <summary>
+    ''' With NeueRunde a new round starts: startanzahl stimuli, one more for each win in a row
+    ''' where bsteigern is set. bklassisch keeps the sequence and lengthens it, otherwise a new one
+    ''' is drawn. Without NeueRunde the current sequence is played again. Each stimulus shows its
+    ''' picture, flashes where bvideoreize is set and plays its sound through mytimer; then the
+    ''' board stays silent for ZwischenWarten ms, at least stille, timed by DoAnimate's pause 99.
+    ''' Answers are taken once the whole sequence has played.
+    ''' </summary>
+    Private Sub playgame(ByVal NeueRunde As Boolean)
+        Dim gs As GameFileSettings.myset = GameSettings.GameSet
+        If NeueRunde Then
+            Dim laenge As Integer = gs.startanzahl
+            If gs.bsteigern Then laenge += GameSettings.Counter_SpieleRichtig
+            If gs.bklassisch And GameSettings.AktuellesSpiel.AufgabeArray IsNot Nothing Then
+                GameSettings.AktuellesSpiel.NewRoundKlasssich(laenge)
+            Else
+                GameSettings.AktuellesSpiel = New GameFileSettings.myspiel(laenge, gs.anzahl, gs.bVerbieteDoppel)
+            End If
+        ElseIf GameSettings.AktuellesSpiel.AufgabeArray Is Nothing Then
+            ' A game just loaded by a chain button has no sequence to play again yet.
+            Exit Sub
+        Else
+            GameSettings.AktuellesSpiel.NewRoundKlasssich(GameSettings.AktuellesSpiel.AufgabeLaenge)
+        End If
+        ShowGAme = True
+        For i As Integer = 1 To GameSettings.AktuellesSpiel.AufgabeLaenge
+            GameSettings.AktuellesSpiel.AufgabeAktuelleStelle = i
+            Dim nr As Integer = GameSettings.AktuellesSpiel.AufgabeArray(i)
+            WPFButton.AnimGifStart(nr)
+            If gs.bvideoreize Then
+                WaiTimeAnimationEnd = True
+                WPFButton.DoAnimate(0.3, nr)
+            End If
+            PlaysoundEnd = False
+            PlaysoundInBackground = nr
+            WarteAufEnde()
+            WPFButton.AnimGifStop(nr)
+            ' Code 99 takes twice the given seconds, so half the pause is passed.
+            WaiTimeAnimationEnd = True
+            WPFButton.DoAnimate(Math.Max(gs.ZwischenWarten, gs.stille) / 2000, 99)
+            WarteAufEnde()
+        Next
+        GameSettings.AktuellesSpiel.AntwortAktuelleStelle = 0
+        ShowGAme = False
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the window alive until the board's animation has ended (VisuEnd) and mytimer has
+    ''' played the queued sound.
+    ''' </summary>
+    Private Sub WarteAufEnde()
+        Do While WaiTimeAnimationEnd Or Not PlaysoundEnd
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+    End Sub
 
     Private Function ShowRichtigFalsch(ByVal aktuellesergebnis As Boolean)
         Dim frm As New FrmRichtigFalsch

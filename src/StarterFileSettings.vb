@@ -8,6 +8,11 @@ Imports System.Runtime.InteropServices
 ''' </summary>
 Public Class StarterFileSettings
 
+    Public Sub New(ByVal filename As String)
+        Thisfilepath = filename
+        importini(filename)
+    End Sub
+
     ''' <summary>
     ''' Returns True only after the whole file has been read. It returns False, after a message box,
     ''' if the file is missing or any line throws. Sections are [key], [text], [init] and numbered
@@ -336,6 +341,10 @@ Public Class StarterFileSettings
         Public d_name As String
         Public d_pos1 As Point
         Public d_size1 As Size
+
+        Public Sub New(ByVal name As String)
+            d_name = name
+        End Sub
     End Structure
 
 End Class
