@@ -217,15 +217,23 @@ Public Class Startbuttons
         ' dialog, and other extensions do nothing.
         Select Case System.IO.Path.GetExtension(dir).ToLower
             Case ".snx"
-                Dim f As New StartGame
-                f.inipath = dir
-                f.Show()
+                ShowGame(dir)
             Case ".ini"
                 Dim st As New Startbuttons
                 st.inipath = dir
                 st.ShowDialog()
         End Select
 
+    End Sub
+
+    ''' <summary>
+    ''' The game window is made in a method of its own, so StarteTest still compiles where the
+    ''' game window's WPF board cannot load (Mono), and the other buttons work there.
+    ''' </summary>
+    Private Sub ShowGame(ByVal dir As String)
+        Dim f As New StartGame
+        f.inipath = dir
+        f.Show()
     End Sub
 
     Private Sub BeendenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
