@@ -16,7 +16,7 @@ Public Class AnimatedGIFControl
     ''' The animation mode is handled by ButtonFlaechen; only the loop count is kept here.
     ''' </summary>
     Public Sub image(ByVal path As String, ByVal animmodus As Integer, ByVal animloop As Integer)
-        decoder = BitmapDecoder.Create(New Uri(path), BitmapCreateOptions.None, BitmapCacheOption.OnLoad)
+        decoder = BitmapDecoder.Create(New Uri(IO.Path.GetFullPath(path)), BitmapCreateOptions.None, BitmapCacheOption.OnLoad)
         Me.animloop = animloop
         frameindex = 0
         Source = decoder.Frames(0)
