@@ -106,7 +106,6 @@ Public Class GameFileSettings
         GameLook = New mylook("")
         GameColors = New myColors("")
         GameHi = New myHi("")
-        GameTexte.info = "" : GameTexte.titel = "" : GameTexte.schriftName = ""
         GameTexte.text1 = "" : GameTexte.text2 = "" : GameTexte.text3 = "" : GameTexte.text4 = ""
         GameTexte.image1.d_name = "" : GameTexte.image2.d_name = "" : GameTexte.image3.d_name = "" : GameTexte.image4.d_name = ""
         Loben = New List(Of mylob)
