@@ -2,8 +2,11 @@ Public Class GameFileTests
 
     Private Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
 
-    Private Shared Function WriteGame(ParamArray lines() As String) As String
-        Dim file = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".snx")
+    ''' <summary>
+    ''' A settings file of the given lines; the readers do not look at its extension.
+    ''' </summary>
+    Friend Shared Function WriteFile(ParamArray lines() As String) As String
+        Dim file = Path.GetTempFileName()
         IO.File.WriteAllLines(file, lines)
         Return file
     End Function
@@ -32,7 +35,7 @@ Public Class GameFileTests
         Assert.Equal({"lob1.wav", "lob2.wav"}, g.LobenWav.Select(Function(l) l.sound))
         Assert.False(g.IsInimanipulated)
 
-        Dim g2 As New GameFileSettings(WriteGame("[colors]", "hell2=102030", "dunkel4=010203", "[hi]", "name=Max", "anzahl=5",
+        Dim g2 As New GameFileSettings(WriteFile("[colors]", "hell2=102030", "dunkel4=010203", "[hi]", "name=Max", "anzahl=5",
                                                  "[texte]", "image3=bild.gif", "imageanimloop=2", "[init]", "logoname=l.png", "logob=50", "logoh=40"))
         Assert.Equal(Color.FromArgb(&H10, &H20, &H30).ToArgb, g2.GameColors.hell(2).ToArgb)
         Assert.Equal(Color.FromArgb(1, 2, 3).ToArgb, g2.GameColors.Dunkel(4).ToArgb)
@@ -48,7 +51,7 @@ Public Class GameFileTests
 
     <Fact>
     Public Sub MissingKeysKeepTheirDefaults()
-        Dim g As New GameFileSettings(WriteGame("[set]", "anzahl=3"))
+        Dim g As New GameFileSettings(WriteFile("[set]", "anzahl=3"))
         Assert.Equal(3, g.GameSet.anzahl)
         Assert.Equal(300, g.GameSet.ZwischenWarten)
         Assert.True(g.GameSet.bshowlob)
@@ -69,7 +72,7 @@ Public Class GameFileTests
         Using closer As New MsgBoxCloser
             Dim missing As New GameFileSettings("/nicht/da/spiel.snx")
             Assert.Equal(2, missing.GameSet.anzahl)
-            Dim g As New GameFileSettings(WriteGame("[set]", "tempo=3", "anzahl=4", "[texte]", "farbe=nicht", "text1=A"))
+            Dim g As New GameFileSettings(WriteFile("[set]", "tempo=3", "anzahl=4", "[texte]", "farbe=nicht", "text1=A"))
             Assert.Equal(4, g.GameSet.anzahl)
             Assert.Equal("", g.GameTexte.text1)
             Assert.Equal(3, closer.Texts.Count)
@@ -94,7 +97,7 @@ Public Class GameFileTests
 
     <Fact>
     Public Sub MissingButtonSoundStopsTheLoad()
-        Dim file = WriteGame("[set]", "anzahl=2", "wave1=" & Path.Combine(Folder, "ton1.wav"), "wave2=fehlt.wav")
+        Dim file = WriteFile("[set]", "anzahl=2", "wave1=" & Path.Combine(Folder, "ton1.wav"), "wave2=fehlt.wav")
         Dim g As New GameFileSettings(file)
         Using closer As New MsgBoxCloser
             Assert.False(g.loadsounds())

@@ -24,8 +24,7 @@ Public Class StarterFileTests
 
     <Fact>
     Public Sub SoundLineResetsTheFlagsBeforeIt()
-        Dim file = Path.GetTempFileName()
-        IO.File.WriteAllLines(file, {"[init]", "sound_loop=true", "sound=a.wav", "sound_restart=TRUE", "logoname=x.png", "logox=5"})
+        Dim file = GameFileTests.WriteFile("[init]", "sound_loop=true", "sound=a.wav", "sound_restart=TRUE", "logoname=x.png", "logox=5")
         Dim st As New StarterFileSettings(file)
         Assert.Equal("a.wav", st.Sound.d_name)
         Assert.False(st.Sound.d_loop)
@@ -55,8 +54,7 @@ Public Class StarterFileTests
         Using closer As New MsgBoxCloser
             Dim missing As New StarterFileSettings("/nicht/da/starter.ini")
             Assert.Equal(0, missing.Levels.Count)
-            Dim file = Path.GetTempFileName()
-            IO.File.WriteAllLines(file, {"[init]", "farbig=1", "[1]", "name=A", "pfad=a.snx", "[init]", "hintergrundfarbe=zzz"})
+            Dim file = GameFileTests.WriteFile("[init]", "farbig=1", "[1]", "name=A", "pfad=a.snx", "[init]", "hintergrundfarbe=zzz")
             Dim st As New StarterFileSettings(file)
             Assert.Equal(1, st.Levels.Count)
             Assert.Equal(3, closer.Texts.Count)
