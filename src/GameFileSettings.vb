@@ -731,7 +731,7 @@ Public Class GameFileSettings
         Public punkteradius2 As Integer
 
         Public Sub New(ByVal cinfo As String)
-            Name = "lkTorte" : punkteradius1 = 15 : punkteradius1 = 28
+            Name = "lkTorte" : punkteradius1 = 15 : punkteradius2 = 28
         End Sub
     End Structure
     Public GameLook As mylook

@@ -59,6 +59,7 @@ Public Class GameFileTests
         Assert.Equal(4, g.GameKette.AnzSiege)
         Assert.True(g.GameKette.NochNichtWiederholt)
         Assert.Equal("lkTorte", g.GameLook.Name)
+        Assert.Equal({15, 28}, {g.GameLook.punkteradius1, g.GameLook.punkteradius2})
         Assert.Equal(Color.FromArgb(&HFF, 0, 0).ToArgb, g.GameColors.hell(1).ToArgb)
         Assert.Equal(1, g.GameHi.Anzahl)
         Assert.Equal("", g.GameTexte.text1)

@@ -29,6 +29,16 @@ Public Class GameRoundTests
     End Sub
 
     ''' <summary>
+    ''' The board's name scope comes from its compiled markup, which its constructor loads.
+    ''' </summary>
+    <Fact>
+    Public Sub BoardMarkupIsCompiledIntoTheProgram()
+        Using reader As New Resources.ResourceReader(GetType(GameFileSettings).Assembly.GetManifestResourceStream("SensoX.g.resources"))
+            Assert.Contains("buttonflaechen.baml", reader.Cast(Of DictionaryEntry).Select(Function(e) CStr(e.Key)))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Shown as Loben shows it: the dialog is hidden, not disposed, so the shared smile picture lives on.
     ''' </summary>
     Private Shared Function ShowLob(ByVal g As GameFileSettings, ByVal lobnr As Integer) As FrmLoben
