@@ -60,6 +60,7 @@ Public Class FrmRichtigFalsch
             Dim vLinearGradientBrush As New Drawing2D.LinearGradientBrush(vR, GameSettings.HintergrundFarbe_init, GameSettings.HintergrundFarbe_ende, Drawing2D.LinearGradientMode.BackwardDiagonal)
 
             e.Graphics.FillRectangle(vLinearGradientBrush, vR)
+            vLinearGradientBrush.Dispose()
         Catch ex As Exception
 
         End Try

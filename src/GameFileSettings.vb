@@ -457,6 +457,7 @@ Public Class GameFileSettings
                     Dim bmp As New Bitmap(Me.pic_richtig.Image)
                     Dim c As Color = bmp.GetPixel(1, 1)
                     bmp.MakeTransparent(c)
+                    Me.pic_richtig.Image.Dispose()
                     Me.pic_richtig.Image = bmp
                 End If
 
@@ -484,6 +485,7 @@ Public Class GameFileSettings
                     Dim bmp As New Bitmap(Me.pic_falsch.Image)
                     Dim c As Color = bmp.GetPixel(1, 1)
                     bmp.MakeTransparent(c)
+                    Me.pic_falsch.Image.Dispose()
                     Me.pic_falsch.Image = bmp
                 End If
             Catch ex As Exception
@@ -790,7 +792,7 @@ Public Class GameFileSettings
         Public d_size1 As Size
     End Structure
     Public Logos As IList(Of myimages)
-    Private d_www1541_key As String
+    Private d_www1541_key As String = "0"
     Property IsInimanipulated As Boolean
         Get
             Return d_www1541_key

@@ -27,7 +27,7 @@ Module Helper
 
 
     End Function
-    Friend Sensoxadminpasswort As String = "xsensox1"
+    Friend Sensoxadminpasswort As String = My.Settings.Adminpasswort
     Friend isadmin As Boolean = False
     ''' <summary>
     ''' e must be a MouseEventArgs, otherwise the conversion throws. Only clicks inside the top-left

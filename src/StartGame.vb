@@ -170,6 +170,7 @@ Public Class StartGame
             Dim rect As New Rectangle(0, 0, Me.Width, Me.Height)
             Dim brush As New LinearGradientBrush(rect, GameSettings.HintergrundFarbe_init, GameSettings.HintergrundFarbe_ende, LinearGradientMode.BackwardDiagonal)
             e.Graphics.FillRectangle(brush, rect)
+            brush.Dispose()
         Catch ex As Exception
         End Try
     End Sub
@@ -237,6 +238,7 @@ Public Class StartGame
         End If
         If GameSettings.GameSet.NextButtons = True Then
             pic_kettezur.Visible = True
+            pic_kettevor.Visible = True
             If Not GameSettings.GameKette.prevsnx.Trim = "" Then
                 pic_kettezur.Enabled = True
             Else
@@ -337,7 +339,7 @@ Public Class StartGame
     Private Function ShowRichtigFalsch(ByVal aktuellesergebnis As Boolean)
         Dim frm As New FrmRichtigFalsch
         frm.richtigwäre = richtigwaere
-        frm.warrichtig = True
+        frm.warrichtig = aktuellesergebnis
         frm.GameSettings = GameSettings
         frm.ShowDialog()
     End Function
@@ -505,6 +507,7 @@ Public Class StartGame
                         file = Helper.GetStartpath(GameSettings.GameKette.nextsnx, Helper.ErsteStarterPfad)
                         MsgBox("Lade nächstes " & Path.GetFileName(file))
                         Sethandler(False)
+                        GameSettings.DisposeGAme()
                         GameSettings = New GameFileSettings(file)
                         stlbl_file.Text = System.IO.Path.GetFileNameWithoutExtension(GameSettings.Thisfilepath)
                     Else
@@ -522,6 +525,7 @@ Public Class StartGame
                     file = Helper.GetStartpath(GameSettings.GameKette.prevsnx, Helper.ErsteStarterPfad)
                     MsgBox("Lade vorheriges " & Path.GetFileName(file))
                     Sethandler(False)
+                    GameSettings.DisposeGAme()
                     GameSettings = New GameFileSettings(file)
                     stlbl_file.Text = System.IO.Path.GetFileNameWithoutExtension(GameSettings.Thisfilepath)
                 Else
@@ -535,7 +539,7 @@ Public Class StartGame
         SetWindowstyle()
         Showlogo()
         SpielKorrektgeladen = True
-        If GameSettings.loadsounds Then
+        If Not GameSettings.loadsounds Then
             SpielKorrektgeladen = False
         End If
         GameSettings.loadpictures()
@@ -557,6 +561,7 @@ Public Class StartGame
                     file = Helper.GetStartpath(GameSettings.GameKette.nextsnx, Helper.ErsteStarterPfad)
                     MsgBox("Lade nächstes " & Path.GetFileName(file))
                     Sethandler(False)
+                    GameSettings.DisposeGAme()
                     GameSettings = New GameFileSettings(file)
                     stlbl_file.Text = System.IO.Path.GetFileNameWithoutExtension(GameSettings.Thisfilepath)
                 Else
@@ -570,6 +575,7 @@ Public Class StartGame
                 file = Helper.GetStartpath(GameSettings.GameKette.prevsnx, Helper.ErsteStarterPfad)
                 MsgBox("Lade vorheriges " & Path.GetFileName(file))
                 Sethandler(False)
+                GameSettings.DisposeGAme()
                 GameSettings = New GameFileSettings(file)
                 stlbl_file.Text = System.IO.Path.GetFileNameWithoutExtension(GameSettings.Thisfilepath)
             Else
@@ -581,7 +587,7 @@ Public Class StartGame
         SetWindowstyle()
         Showlogo()
         SpielKorrektgeladen = True
-        If GameSettings.loadsounds Then
+        If Not GameSettings.loadsounds Then
             SpielKorrektgeladen = False
         End If
         If Not GameSettings.loadpictures() Then
@@ -641,7 +647,6 @@ Public Class StartGame
     Private Sub pic_kettezur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pic_kettezur.Click
         Kette(False)
         If GameSettings.GameSet.NextButtons Then
-            playgame(False)
             SpielStarten = True
             ErgebnissTimer.Interval = CInt(GameSettings.GameSet.StartDelay)
             ErgebnissTimer.Enabled = True
@@ -654,7 +659,6 @@ Public Class StartGame
     Private Sub pic_kettevor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pic_kettevor.Click
         Kette(True)
         If GameSettings.GameSet.NextButtons Then
-            playgame(False)
             SpielStarten = True
             ErgebnissTimer.Interval = CInt(GameSettings.GameSet.StartDelay)
             ErgebnissTimer.Enabled = True
@@ -695,14 +699,15 @@ Public Class StartGame
     End Sub
 
     ''' <summary>
-    ''' Cancel returns an empty string and leaves the value unchanged. Non-numeric text makes CLng
-    ''' throw, and values above Int32 range overflow at CInt.
+    ''' Cancel returns an empty string; it, text that is not a whole number and numbers beyond Int32
+    ''' range leave the value unchanged.
     ''' </summary>
     Private Sub Picstilledauer_Click(sender As System.Object, e As System.EventArgs) Handles Picstilledauer.Click
         Dim Text As String
+        Dim ms As Integer
         Text = InputBox("Diese Funktion ist von 10 ms bis einige Sekunden einstellbar. Diese Einstellung ist wichtig um herauszufinden, bei welchem Zeitintervall zwischen den jeweiligen Reizen die Wahrnehmung am besten anspricht. Ist das Intervall zu kurz, kann die zentrale Hörverarbeitung die Reize schwer unterscheiden. Ist das Intervall zu lang, ist das Kurzzeitgedächtnis mehr gefordert. Wählen Sie diese Funktion, wenn Sie glauben, dass für Ihr Kind die Reize zu schnell aufeinanderfolgen.", "Mindest Stilledauer", My.Settings.Stilledauerms.ToString)
-        If Not Text = "" Then
-            My.Settings.Stilledauerms = CLng(Text)
+        If Integer.TryParse(Text, ms) Then
+            My.Settings.Stilledauerms = ms
             My.Settings.Save()
             GameSettings.GameSet.stille = CInt(My.Settings.Stilledauerms)
         End If

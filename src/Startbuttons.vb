@@ -134,6 +134,7 @@ Public Class Startbuttons
             ' Paint errors are swallowed, so painting before the settings are loaded does not
             ' fail.
             e.Graphics.FillRectangle(b, rec)
+            b.Dispose()
         Catch ex As Exception
 
         End Try
@@ -222,6 +223,7 @@ Public Class Startbuttons
                 Dim st As New Startbuttons
                 st.inipath = dir
                 st.ShowDialog()
+                st.Dispose()
         End Select
 
     End Sub

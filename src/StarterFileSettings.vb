@@ -178,6 +178,7 @@ Public Class StarterFileSettings
             fsini.Close()
             Return True
         Catch ex As Exception
+            If sinir IsNot Nothing Then sinir.Close()
             ' templine is still Nothing when the failure happened before the first line containing
             ' "=".
             If templine Is Nothing Then
@@ -203,7 +204,7 @@ Public Class StarterFileSettings
     Private d_ButtonSize_init As Size
     Dim d_color_init As Integer
     Dim d_Levels As Collection
-    Private d_www1541_key As String
+    Private d_www1541_key As String = "0"
     Public Demoinfo As String
     Public Sound As mysound
     Public Thisfilepath As String

@@ -66,6 +66,7 @@ Public Class GameFileTests
         Assert.Equal("", g.GameTexte.image4.d_name)
         Assert.Empty(g.Loben)
         Assert.Empty(g.Logos)
+        Assert.False(g.IsInimanipulated)
     End Sub
 
     <Fact>

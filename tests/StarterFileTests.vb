@@ -30,6 +30,7 @@ Public Class StarterFileTests
         Assert.False(st.Sound.d_loop)
         Assert.True(st.Sound.d_restart)
         Assert.Empty(st.Logos)
+        Assert.False(st.IsInimanipulated)
     End Sub
 
     <Fact>

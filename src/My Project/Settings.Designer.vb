@@ -1,5 +1,6 @@
 '------------------------------------------------------------------------------
-' Generated from Settings.settings: the user settings that the program keeps between runs.
+' Generated from Settings.settings: the user settings that the program keeps between runs, and
+' the admin password, which SensoX.exe.config can change.
 '------------------------------------------------------------------------------
 
 Namespace My
@@ -64,6 +65,15 @@ Namespace My
             Set(ByVal value As Long)
                 Me("Stilledauerms") = value
             End Set
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("xsensox1")> _
+        Public ReadOnly Property Adminpasswort() As String
+            Get
+                Return CType(Me("Adminpasswort"), String)
+            End Get
         End Property
     End Class
 End Namespace
