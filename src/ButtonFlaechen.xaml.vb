@@ -42,7 +42,7 @@ Partial Public Class ButtonFlaechen
     Dim myellipse3 As Ellipse
     Dim myellipse4 As Ellipse
 
-    Private Sub UserControl2_SizeChanged(ByVal sender As Object, ByVal e As System.Windows.SizeChangedEventArgs) Handles Me.SizeChanged
+    Private Sub ButtonFlaechen_SizeChanged(ByVal sender As Object, ByVal e As System.Windows.SizeChangedEventArgs) Handles Me.SizeChanged
         Dim i As Integer = CInt(Me.ActualWidth)
 
     End Sub
@@ -73,42 +73,42 @@ Partial Public Class ButtonFlaechen
 
         End Try
         Try
-            RemoveHandler myPolygon1.MouseDown, AddressOf EllipseButton_MouseUp
+            RemoveHandler myPolygon1.MouseDown, AddressOf EllipseButton_MouseDown
         Catch ex As Exception
 
         End Try
         Try
-            RemoveHandler myPolygon2.MouseDown, AddressOf EllipseButton_MouseUp
+            RemoveHandler myPolygon2.MouseDown, AddressOf EllipseButton_MouseDown
         Catch ex As Exception
 
         End Try
         Try
-            RemoveHandler myPolygon3.MouseDown, AddressOf EllipseButton_MouseUp
+            RemoveHandler myPolygon3.MouseDown, AddressOf EllipseButton_MouseDown
         Catch ex As Exception
 
         End Try
         Try
-            RemoveHandler myPolygon4.MouseDown, AddressOf EllipseButton_MouseUp
+            RemoveHandler myPolygon4.MouseDown, AddressOf EllipseButton_MouseDown
         Catch ex As Exception
 
         End Try
         Try
-            RemoveHandler myellipse1.MouseDown, AddressOf EllipseButton_MouseUp
+            RemoveHandler myellipse1.MouseDown, AddressOf EllipseButton_MouseDown
         Catch ex As Exception
 
         End Try
         Try
-            RemoveHandler myellipse2.MouseDown, AddressOf EllipseButton_MouseUp
+            RemoveHandler myellipse2.MouseDown, AddressOf EllipseButton_MouseDown
         Catch ex As Exception
 
         End Try
         Try
-            RemoveHandler myellipse3.MouseDown, AddressOf EllipseButton_MouseUp
+            RemoveHandler myellipse3.MouseDown, AddressOf EllipseButton_MouseDown
         Catch ex As Exception
 
         End Try
         Try
-            RemoveHandler myellipse4.MouseDown, AddressOf EllipseButton_MouseUp
+            RemoveHandler myellipse4.MouseDown, AddressOf EllipseButton_MouseDown
         Catch ex As Exception
 
         End Try
@@ -338,10 +338,10 @@ Partial Public Class ButtonFlaechen
         myPolygon2.Tag = "2"
         myPolygon3.Tag = "3"
         myPolygon4.Tag = "4"
-        AddHandler myPolygon1.MouseDown, AddressOf EllipseButton_MouseUp
-        AddHandler myPolygon2.MouseDown, AddressOf EllipseButton_MouseUp
-        AddHandler myPolygon3.MouseDown, AddressOf EllipseButton_MouseUp
-        AddHandler myPolygon4.MouseDown, AddressOf EllipseButton_MouseUp
+        AddHandler myPolygon1.MouseDown, AddressOf EllipseButton_MouseDown
+        AddHandler myPolygon2.MouseDown, AddressOf EllipseButton_MouseDown
+        AddHandler myPolygon3.MouseDown, AddressOf EllipseButton_MouseDown
+        AddHandler myPolygon4.MouseDown, AddressOf EllipseButton_MouseDown
         myPolygon1.Name = "poli1"
         myPolygon2.Name = "poli2"
         myPolygon3.Name = "poli3"
@@ -490,7 +490,7 @@ Partial Public Class ButtonFlaechen
             addcanvas.Children.Add(tbox)
             ' The label canvas is a sibling of the shapes and lies above them, so a click on a
             ' label would not bubble to the button under it; the label needs its own handler.
-            AddHandler tbox.MouseDown, AddressOf EllipseButton_MouseUp
+            AddHandler tbox.MouseDown, AddressOf EllipseButton_MouseDown
         End If
 
     End Function
@@ -592,7 +592,7 @@ Partial Public Class ButtonFlaechen
                             ' earlier build is replaced with a new control before it goes onto
                             ' this canvas.
                             If pict1.Tag = 1 Then
-                                RemoveHandler pict1.MouseDown, AddressOf EllipseButton_MouseUp
+                                RemoveHandler pict1.MouseDown, AddressOf EllipseButton_MouseDown
                                 xcanvas.Children.Remove(pict1)
                                 pict1 = New AnimatedGIFControl
                             End If
@@ -607,7 +607,7 @@ Partial Public Class ButtonFlaechen
                             pict1.Height = defimagesize
                             pict1.Margin = New Thickness(posx, posy, 0, 0)
                             pict1.Tag = number
-                            AddHandler pict1.MouseDown, AddressOf EllipseButton_MouseUp
+                            AddHandler pict1.MouseDown, AddressOf EllipseButton_MouseDown
                             xcanvas.Children.Add(pict1)
                             ' Mode 1 keeps every picture running from the moment it is shown.
                             If xgamesettings.GameTexte.ImageAnimModus = 1 Then
@@ -621,7 +621,7 @@ Partial Public Class ButtonFlaechen
                     Case 2
                         Try
                             If pict2.Tag = 2 Then
-                                RemoveHandler pict2.MouseDown, AddressOf EllipseButton_MouseUp
+                                RemoveHandler pict2.MouseDown, AddressOf EllipseButton_MouseDown
                                 xcanvas.Children.Remove(pict2)
                                 pict2 = New AnimatedGIFControl
                             End If
@@ -634,7 +634,7 @@ Partial Public Class ButtonFlaechen
                             pict2.Height = defimagesize
                             pict2.Margin = New Thickness(posx, posy, 0, 0)
                             pict2.Tag = number
-                            AddHandler pict2.MouseDown, AddressOf EllipseButton_MouseUp
+                            AddHandler pict2.MouseDown, AddressOf EllipseButton_MouseDown
                             xcanvas.Children.Add(pict2)
                             If xgamesettings.GameTexte.ImageAnimModus = 1 Then
                                 pict2.StartAnimate()
@@ -647,7 +647,7 @@ Partial Public Class ButtonFlaechen
                     Case 3
                         Try
                             If pict3.Tag = 3 Then
-                                RemoveHandler pict3.MouseDown, AddressOf EllipseButton_MouseUp
+                                RemoveHandler pict3.MouseDown, AddressOf EllipseButton_MouseDown
                                 xcanvas.Children.Remove(pict3)
                                 pict3 = New AnimatedGIFControl
                             End If
@@ -661,7 +661,7 @@ Partial Public Class ButtonFlaechen
                             pict3.Margin = New Thickness(posx, posy, 0, 0)
                             If Not pict3.Tag = 3 Then
                                 pict3.Tag = number
-                                AddHandler pict3.MouseDown, AddressOf EllipseButton_MouseUp
+                                AddHandler pict3.MouseDown, AddressOf EllipseButton_MouseDown
                                 xcanvas.Children.Add(pict3)
                             End If
 
@@ -675,7 +675,7 @@ Partial Public Class ButtonFlaechen
                     Case 4
                         Try
                             If pict4.Tag = 4 Then
-                                RemoveHandler pict4.MouseDown, AddressOf EllipseButton_MouseUp
+                                RemoveHandler pict4.MouseDown, AddressOf EllipseButton_MouseDown
                                 xcanvas.Children.Remove(pict4)
                                 pict4 = New AnimatedGIFControl
                             End If
@@ -689,7 +689,7 @@ Partial Public Class ButtonFlaechen
                             pict4.Margin = New Thickness(posx, posy, 0, 0)
                             If Not pict4.Tag = 4 Then
                                 pict4.Tag = number
-                                AddHandler pict4.MouseDown, AddressOf EllipseButton_MouseUp
+                                AddHandler pict4.MouseDown, AddressOf EllipseButton_MouseDown
                                 xcanvas.Children.Add(pict4)
                             End If
                             If xgamesettings.GameTexte.ImageAnimModus = 1 Then
@@ -858,10 +858,10 @@ Partial Public Class ButtonFlaechen
         myPolygon2.Tag = "2"
         myPolygon3.Tag = "3"
         myPolygon4.Tag = "4"
-        AddHandler myPolygon1.MouseDown, AddressOf EllipseButton_MouseUp
-        AddHandler myPolygon2.MouseDown, AddressOf EllipseButton_MouseUp
-        AddHandler myPolygon3.MouseDown, AddressOf EllipseButton_MouseUp
-        AddHandler myPolygon4.MouseDown, AddressOf EllipseButton_MouseUp
+        AddHandler myPolygon1.MouseDown, AddressOf EllipseButton_MouseDown
+        AddHandler myPolygon2.MouseDown, AddressOf EllipseButton_MouseDown
+        AddHandler myPolygon3.MouseDown, AddressOf EllipseButton_MouseDown
+        AddHandler myPolygon4.MouseDown, AddressOf EllipseButton_MouseDown
         myPolygon1.Name = "poli1"
         myPolygon2.Name = "poli2"
         myPolygon3.Name = "poli3"
@@ -1066,10 +1066,10 @@ Partial Public Class ButtonFlaechen
         myellipse2.Tag = "2"
         myellipse3.Tag = "3"
         myellipse4.Tag = "4"
-        AddHandler myellipse1.MouseDown, AddressOf EllipseButton_MouseUp
-        AddHandler myellipse2.MouseDown, AddressOf EllipseButton_MouseUp
-        AddHandler myellipse3.MouseDown, AddressOf EllipseButton_MouseUp
-        AddHandler myellipse4.MouseDown, AddressOf EllipseButton_MouseUp
+        AddHandler myellipse1.MouseDown, AddressOf EllipseButton_MouseDown
+        AddHandler myellipse2.MouseDown, AddressOf EllipseButton_MouseDown
+        AddHandler myellipse3.MouseDown, AddressOf EllipseButton_MouseDown
+        AddHandler myellipse4.MouseDown, AddressOf EllipseButton_MouseDown
         myellipse1.Name = "poli1"
         myellipse2.Name = "poli2"
         myellipse3.Name = "poli3"
@@ -1146,10 +1146,10 @@ Partial Public Class ButtonFlaechen
 
     End Sub
     ''' <summary>
-    ''' This handler is attached to MouseDown, not MouseUp, so a button counts as pressed when the
-    ''' mouse goes down. Slices, pads, keys, labels and pictures all use it.
+    ''' A button counts as pressed when the mouse goes down. Slices, pads, keys, labels and pictures
+    ''' all use this handler.
     ''' </summary>
-    Private Sub EllipseButton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs)
+    Private Sub EllipseButton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Input.MouseButtonEventArgs)
 
         Dim buttonnumber As Integer = 0
 
@@ -1202,13 +1202,13 @@ Partial Public Class ButtonFlaechen
     ''' </summary>
     Public Function DoAnimate(ByVal speed As Double, ByVal ButtonNumber As Integer)
 
-        AnimateButtonsOK(ButtonNumber, speed)
+        AnimateButton(ButtonNumber, speed)
     End Function
     Public Function DoAnimateAll(ByVal speed As Double, ByVal AnimateOK As Boolean)
 
-        AnimateAlleButtonsNichtOK(speed, AnimateOK)
+        AnimateAlleButtons(speed, AnimateOK)
     End Function
-    Private Function AnimateButtonsOK(ByVal ButtonNumber As Integer, ByVal speed As Double)
+    Private Function AnimateButton(ByVal ButtonNumber As Integer, ByVal speed As Double)
         Dim myColorAnimation As New ColorAnimation
         Dim tempcolor As Color
         ' A number other than 1 to 4 or 99 starts no storyboard, so VisuEnd is never raised for
@@ -1287,7 +1287,7 @@ Partial Public Class ButtonFlaechen
     ''' All four buttons flash green when animateok is True and red when it is False, each from
     ''' white and back, then VisuEnd is raised four times.
     ''' </summary>
-    Private Function AnimateAlleButtonsNichtOK(ByVal speed As Double, ByVal animateok As Boolean)
+    Private Function AnimateAlleButtons(ByVal speed As Double, ByVal animateok As Boolean)
         Dim myColorAnimation2, myColorAnimation3, myColorAnimation4 As ColorAnimation
         Dim myColorAnimation As New ColorAnimation
         myColorAnimation.From = Colors.White

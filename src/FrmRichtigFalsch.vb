@@ -12,13 +12,13 @@ Public Class FrmRichtigFalsch
     ''' <summary>
     ''' This works from any focused control because the designer sets KeyPreview.
     ''' </summary>
-    Private Sub FrmREFa_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FrmRichtigFalsch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter, Keys.Escape : Me.Close()
         End Select
     End Sub
 
-    Private Sub FrmREFa_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmRichtigFalsch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SetWindowstyle()
         If GameSettings.AktuellesSpiel.AktuellesErgebnis Then
 

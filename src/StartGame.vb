@@ -41,7 +41,7 @@ Public Class StartGame
     ''' click reaches it afterwards. The position is saved while GameSet can still be read. It is
     ''' never saved in fullscreen, so the 0,0 origin never overwrites it.
     ''' </summary>
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub StartGame_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             mytimer.Enabled = False
         Catch ex As Exception
@@ -53,7 +53,7 @@ Public Class StartGame
         End Try
         Sethandler(False)
         If Not GameSettings.GameSet.bfullscreen Then
-            gestwinposstring()
+            SaveWinpos()
             My.Settings.Save()
         End If
         Try
@@ -74,7 +74,7 @@ Public Class StartGame
     ''' inipath must name a file before Load. GetDirectoryName throws on an empty string and returns
     ''' Nothing for a bare root, which would fail at EndsWith.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub StartGame_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim file As String = "fr900.snx"
         Dim pfad As String = ""
         pfad = System.IO.Path.GetDirectoryName(inipath)
@@ -101,7 +101,7 @@ Public Class StartGame
         SetNextButton()
         Sethandler(True)
         ' mytimer plays the sounds that playgame and the answers queue in PlaysoundInBackground.
-        Button3_Click(Me, EventArgs.Empty)
+        StartMytimer(Me, EventArgs.Empty)
         ' The first sequence starts StartDelay ms after Load through the tick, so the window is
         ' shown before anything plays.
         SpielStarten = True
@@ -152,7 +152,7 @@ Public Class StartGame
     ''' Only a Normal window is stored, so minimizing or maximizing never overwrites the last real
     ''' position. The third field is therefore always Normal.
     ''' </summary>
-    Public Sub gestwinposstring()
+    Public Sub SaveWinpos()
         If Me.WindowState = FormWindowState.Normal Then
             Dim winpos As String = Me.Location.X.ToString
             winpos = winpos & "#" & Me.Location.Y.ToString
@@ -270,7 +270,7 @@ Public Class StartGame
         playgame(True)
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StartMytimer(ByVal sender As System.Object, ByVal e As System.EventArgs)
         mytimer.Interval = 100
         mytimer.Start()
     End Sub
@@ -498,7 +498,7 @@ Public Class StartGame
         End If
     End Sub
 
-    Private Sub lölölLoadGameKette(ByVal Naechstes As Boolean)
+    Private Sub LoadGameKetteDirekt(ByVal Naechstes As Boolean)
         Dim file As String = ""
         If Naechstes Then
             If GameSettings.Counter_SpieleRichtig >= GameSettings.GameKette.AnzSiege Then

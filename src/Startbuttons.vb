@@ -21,8 +21,8 @@ Public Class Startbuttons
         Helper.OpenIniForAdmin(StarterSettings.Thisfilepath, e)
     End Sub
 
-    Private Sub Form1_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        gestwinposstring()
+    Private Sub Startbuttons_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        SaveWinpos()
         My.Settings.Save()
     End Sub
 
@@ -33,7 +33,7 @@ Public Class Startbuttons
         End Select
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Startbuttons_Load(sender As Object, e As EventArgs) Handles Me.Load
         If splashwasshown = False Then
             SplashScreen1.ShowDialog()
         End If
@@ -116,7 +116,7 @@ Public Class Startbuttons
         End Try
     End Sub
 
-    Public Sub gestwinposstring()
+    Public Sub SaveWinpos()
         ' The position is written only in Normal state, so closing while maximized keeps the last
         ' normal position.
         If Me.WindowState = FormWindowState.Normal Then
