@@ -26,7 +26,7 @@ Partial Public Class ButtonFlaechen
     ''' Set by every build so that the next build unregisters the gradient names before it registers
     ''' them again.
     ''' </summary>
-    Dim hasregisterednamnes As Boolean = False
+    Dim hasregisterednames As Boolean = False
     Dim pict1 As New AnimatedGIFControl
     Dim pict2 As New AnimatedGIFControl
     Dim pict3 As New AnimatedGIFControl
@@ -180,10 +180,10 @@ Partial Public Class ButtonFlaechen
         Dim ausserkreis As Integer
         ' RegisterName throws when a name is already in the scope, so a second build must first
         ' unregister the four gradient names through DisposeManual.
-        If hasregisterednamnes = True Then
+        If hasregisterednames = True Then
             DisposeManual()
         End If
-        hasregisterednamnes = True
+        hasregisterednames = True
 
         ' Every build makes a new grid and new shapes; the old board is not reused.
         mygrid = New Grid
@@ -500,20 +500,20 @@ Partial Public Class ButtonFlaechen
         ' and imagezoom 0 makes the picture 0 wide.
         Dim defimagesize As Integer = CInt(ellipsebuttonsize / 8)
         defimagesize = CInt(defimagesize * (xgamesettings.GameTexte.imagezoom / 100))
-        Dim xxx As String = 0
+        Dim imagename As String = ""
 
         Select Case number
             Case 1
-                xxx = xgamesettings.GameTexte.image1.d_name.Trim
+                imagename = xgamesettings.GameTexte.image1.d_name.Trim
             Case 2
-                xxx = xgamesettings.GameTexte.image2.d_name.Trim
+                imagename = xgamesettings.GameTexte.image2.d_name.Trim
             Case 3
-                xxx = xgamesettings.GameTexte.image3.d_name.Trim
+                imagename = xgamesettings.GameTexte.image3.d_name.Trim
             Case 4
-                xxx = xgamesettings.GameTexte.image4.d_name.Trim
+                imagename = xgamesettings.GameTexte.image4.d_name.Trim
         End Select
 
-        If xgamesettings.GameSet.anzahl >= 1 And Not xxx = "" Then
+        If xgamesettings.GameSet.anzahl >= 1 And Not imagename = "" Then
             Dim posy, posx As Integer
             Select Case gamelook.ToLower
                 ' On the pie looks each picture is centred on the middle of its quarter, then
@@ -583,7 +583,7 @@ Partial Public Class ButtonFlaechen
 
 
             ''get picturepath
-            Dim path As String = xgamesettings.GetItempath(xxx, True)
+            Dim path As String = xgamesettings.GetItempath(imagename, True)
             Try
                 Select Case number
                     Case 1
@@ -715,10 +715,10 @@ Partial Public Class ButtonFlaechen
         Dim versatz As Integer
         Dim bWithRandConture As Boolean
         Dim ausserkreis As Integer
-        If hasregisterednamnes = True Then
+        If hasregisterednames = True Then
             DisposeManual()
         End If
-        hasregisterednamnes = True
+        hasregisterednames = True
 
         mygrid = New Grid
         mygrid.Width = size
@@ -730,12 +730,12 @@ Partial Public Class ButtonFlaechen
         size = size - 10
 
 
-        Dim breite, volph As Integer
+        Dim breite, tastenbreite As Integer
         Dim withziffer As Boolean
         breite = size
         ' Example: a board of 400 gives size 390, keys 98 wide and 312 high.
-        volph = CInt(size / 4)
-        Dim piohmalhalteininStrich As Integer = CInt(size * 0.8)
+        tastenbreite = CInt(size / 4)
+        Dim tastenhoehe As Integer = CInt(size * 0.8)
         withziffer = False
         Dim mPointCollection As New PointCollection()
         mPointCollection.Add(New Point(50, 50))
@@ -748,29 +748,29 @@ Partial Public Class ButtonFlaechen
         myPolygon4 = New Polygon()
         myPolygon1.Points = mPointCollection
         myPolygon1.Fill = Brushes.Blue
-        myPolygon1.Width = volph
-        myPolygon1.Height = piohmalhalteininStrich
+        myPolygon1.Width = tastenbreite
+        myPolygon1.Height = tastenhoehe
         myPolygon1.Stretch = Stretch.Fill
         myPolygon1.Stroke = Brushes.Silver
         myPolygon1.StrokeThickness = 1
         myPolygon2.Points = mPointCollection
         myPolygon2.Fill = Brushes.Blue
-        myPolygon2.Width = volph
-        myPolygon2.Height = piohmalhalteininStrich
+        myPolygon2.Width = tastenbreite
+        myPolygon2.Height = tastenhoehe
         myPolygon2.Stretch = Stretch.Fill
         myPolygon2.Stroke = Brushes.Silver
         myPolygon2.StrokeThickness = 1
         myPolygon3.Points = mPointCollection
         myPolygon3.Fill = Brushes.Blue
-        myPolygon3.Width = volph
-        myPolygon3.Height = piohmalhalteininStrich
+        myPolygon3.Width = tastenbreite
+        myPolygon3.Height = tastenhoehe
         myPolygon3.Stretch = Stretch.Fill
         myPolygon3.Stroke = Brushes.Silver
         myPolygon3.StrokeThickness = 1
         myPolygon4.Points = mPointCollection
         myPolygon4.Fill = Brushes.Blue
-        myPolygon4.Width = volph
-        myPolygon4.Height = piohmalhalteininStrich
+        myPolygon4.Width = tastenbreite
+        myPolygon4.Height = tastenhoehe
         myPolygon4.Stretch = Stretch.Fill
         myPolygon4.Stroke = Brushes.Silver
         myPolygon4.StrokeThickness = 1
@@ -884,23 +884,23 @@ Partial Public Class ButtonFlaechen
         ''add text to buttons
         Dim textcanv As New Canvas
         Dim textRect As New Rect
-        textRect.X = 5 + volph / 2
+        textRect.X = 5 + tastenbreite / 2
         ' The label and picture sit 30 pixels above the bottom of the key; with the example
         ' numbers that is y 282.
-        textRect.Y = piohmalhalteininStrich - 30
+        textRect.Y = tastenhoehe - 30
         AddText(1, textcanv, size, textRect, xgamesettings.GameLook.Name)
         AddImage(1, textcanv, size, textRect, xgamesettings.GameLook.Name)
         ' Each step adds one key width plus 3 for the right margin of the key before.
-        textRect.X = 8 + volph / 2 + volph
-        textRect.Y = piohmalhalteininStrich - 30
+        textRect.X = 8 + tastenbreite / 2 + tastenbreite
+        textRect.Y = tastenhoehe - 30
         AddText(2, textcanv, size, textRect, xgamesettings.GameLook.Name)
         AddImage(2, textcanv, size, textRect, xgamesettings.GameLook.Name)
-        textRect.X = 11 + volph / 2 + volph + volph
-        textRect.Y = piohmalhalteininStrich - 30
+        textRect.X = 11 + tastenbreite / 2 + tastenbreite + tastenbreite
+        textRect.Y = tastenhoehe - 30
         AddText(3, textcanv, size, textRect, xgamesettings.GameLook.Name)
         AddImage(3, textcanv, size, textRect, xgamesettings.GameLook.Name)
-        textRect.X = 14 + volph / 2 + volph + volph + volph
-        textRect.Y = piohmalhalteininStrich - 30
+        textRect.X = 14 + tastenbreite / 2 + tastenbreite + tastenbreite + tastenbreite
+        textRect.Y = tastenhoehe - 30
         AddText(4, textcanv, size, textRect, xgamesettings.GameLook.Name)
         AddImage(4, textcanv, size, textRect, xgamesettings.GameLook.Name)
         mygrid.Children.Add(textcanv)
@@ -916,14 +916,14 @@ Partial Public Class ButtonFlaechen
         Me.Content = mygrid
 
     End Sub
-    Private Sub createtrommel(ByVal size As Integer, ByVal ausenkreise As Integer, ByVal innenkreis As Integer)
-        Dim cannvaswidth, ausserkreis, innerkreisreal As Integer
+    Private Sub createtrommel(ByVal size As Integer, ByVal aussenkreise As Integer, ByVal innenkreis As Integer)
+        Dim cannvaswidth, ausserkreis, kreisgroesse As Integer
         Dim bWithRandConture As Boolean
 
-        If hasregisterednamnes = True Then
+        If hasregisterednames = True Then
             DisposeManual()
         End If
-        hasregisterednamnes = True
+        hasregisterednames = True
 
         mygrid = New Grid
         mygrid.Width = size
@@ -936,10 +936,10 @@ Partial Public Class ButtonFlaechen
         ' At 50 percent a pad is half the board, and pads centred on the quarter points just
         ' touch, so the cap keeps them from overlapping. For size 300 and 40 percent each pad is
         ' 120 across.
-        If ausenkreise > 50 Then ausenkreise = 50
-        innerkreisreal = CInt(size * ausenkreise / 100)
+        If aussenkreise > 50 Then aussenkreise = 50
+        kreisgroesse = CInt(size * aussenkreise / 100)
         ' A percentage of 0 or less still gives a pad of 10 pixels.
-        If innerkreisreal < 10 Then innerkreisreal = 10
+        If kreisgroesse < 10 Then kreisgroesse = 10
 
         If innenkreis > 50 Then innenkreis = 50
         Dim innerkreis As Integer = CInt(size * innenkreis / 100)
@@ -958,8 +958,8 @@ Partial Public Class ButtonFlaechen
         myinnerellipse.Stroke = Brushes.Silver
         myinnerellipse.StrokeThickness = 1
         myellipse1.Fill = Brushes.Blue
-        myellipse1.Width = innerkreisreal
-        myellipse1.Height = innerkreisreal
+        myellipse1.Width = kreisgroesse
+        myellipse1.Height = kreisgroesse
 
         myellipse1.Stretch = Stretch.Fill
         myellipse1.Stroke = Brushes.Silver
@@ -967,24 +967,24 @@ Partial Public Class ButtonFlaechen
 
 
         myellipse2.Fill = Brushes.Blue
-        myellipse2.Width = innerkreisreal
-        myellipse2.Height = innerkreisreal
+        myellipse2.Width = kreisgroesse
+        myellipse2.Height = kreisgroesse
         myellipse2.Stretch = Stretch.Fill
         myellipse2.Stroke = Brushes.Silver
         myellipse2.StrokeThickness = 1
 
 
         myellipse3.Fill = Brushes.Blue
-        myellipse3.Width = innerkreisreal
-        myellipse3.Height = innerkreisreal
+        myellipse3.Width = kreisgroesse
+        myellipse3.Height = kreisgroesse
         myellipse3.Stretch = Stretch.Fill
         myellipse3.Stroke = Brushes.Silver
         myellipse3.StrokeThickness = 1
 
 
         myellipse4.Fill = Brushes.Blue
-        myellipse4.Width = innerkreisreal
-        myellipse4.Height = innerkreisreal
+        myellipse4.Width = kreisgroesse
+        myellipse4.Height = kreisgroesse
         myellipse4.Stretch = Stretch.Fill
         myellipse4.Stroke = Brushes.Silver
         myellipse4.StrokeThickness = 1
@@ -1081,57 +1081,57 @@ Partial Public Class ButtonFlaechen
         myellipse3.Margin = New Thickness(0, 0, 3, 3)
         myellipse4.Margin = New Thickness(0, 0, 3, 3)
 
-        Dim canvauser As New Canvas
-        Dim Left1, Top1, topohneinnerellinsen, top2 As Integer
+        Dim padcanvas As New Canvas
+        Dim Left1, Top1, left2ohneinnerellinsen, top2 As Integer
 
         ' Pad centres sit at a quarter and three quarters of the board on each axis. For size 300
         ' and pads of 120 the left pads start at 15 and the right pads at 165.
-        Left1 = CInt(size / 4 - innerkreisreal / 2)
-        topohneinnerellinsen = CInt(size / 4 + innerkreisreal / 2)
-        top2 = CInt(size / 4 - innerkreisreal / 2)
-        Dim left2ohneinnerellinsen As Integer = CInt(size / 4 + innerkreisreal / 2)
+        Left1 = CInt(size / 4 - kreisgroesse / 2)
+        left2ohneinnerellinsen = CInt(size / 4 + kreisgroesse / 2)
+        top2 = CInt(size / 4 - kreisgroesse / 2)
+        Dim topohneinnerellinsen As Integer = CInt(size / 4 + kreisgroesse / 2)
         Canvas.SetLeft(myellipse1, Left1)
-        Canvas.SetLeft(myellipse2, size - topohneinnerellinsen)
+        Canvas.SetLeft(myellipse2, size - left2ohneinnerellinsen)
         Canvas.SetTop(myellipse1, top2)
         Canvas.SetTop(myellipse2, top2)
         Canvas.SetLeft(myellipse3, Left1)
-        Canvas.SetLeft(myellipse4, size - topohneinnerellinsen)
-        Canvas.SetTop(myellipse3, size - left2ohneinnerellinsen)
-        Canvas.SetTop(myellipse4, size - left2ohneinnerellinsen)
+        Canvas.SetLeft(myellipse4, size - left2ohneinnerellinsen)
+        Canvas.SetTop(myellipse3, size - topohneinnerellinsen)
+        Canvas.SetTop(myellipse4, size - topohneinnerellinsen)
 
 
         Canvas.SetLeft(myinnerellipse, size / 2 - innerkreis / 2)
         Canvas.SetTop(myinnerellipse, size / 2 - innerkreis / 2)
         ' Pads go onto the canvas before the labels and pictures, so those are drawn on top.
-        canvauser.Children.Add(myellipse1)
-        canvauser.Children.Add(myellipse2)
-        canvauser.Children.Add(myellipse3)
-        canvauser.Children.Add(myellipse4)
+        padcanvas.Children.Add(myellipse1)
+        padcanvas.Children.Add(myellipse2)
+        padcanvas.Children.Add(myellipse3)
+        padcanvas.Children.Add(myellipse4)
         ' The test uses the capped percentage, so 0 or less hides the centre circle even though
         ' its size was raised to 10.
-        If innenkreis > 0 Then canvauser.Children.Add(myinnerellipse)
-        mygrid.Children.Add(canvauser)
+        If innenkreis > 0 Then padcanvas.Children.Add(myinnerellipse)
+        mygrid.Children.Add(padcanvas)
 
         ''add text to buttons
 
         Dim textRect As New Rect
         ' Labels and pictures are centred on each pad's centre.
-        textRect.X = Left1 + innerkreisreal / 2
-        textRect.Y = top2 + innerkreisreal / 2
-        AddText(1, canvauser, size, textRect, xgamesettings.GameLook.Name)
-        AddImage(1, canvauser, size, textRect, xgamesettings.GameLook.Name)
-        textRect.X = size - topohneinnerellinsen + innerkreisreal / 2
-        textRect.Y = top2 + innerkreisreal / 2
-        AddText(2, canvauser, size, textRect, xgamesettings.GameLook.Name)
-        AddImage(2, canvauser, size, textRect, xgamesettings.GameLook.Name)
-        textRect.X = Left1 + innerkreisreal / 2
-        textRect.Y = size - left2ohneinnerellinsen + innerkreisreal / 2
-        AddText(3, canvauser, size, textRect, xgamesettings.GameLook.Name)
-        AddImage(3, canvauser, size, textRect, xgamesettings.GameLook.Name)
-        textRect.X = size - topohneinnerellinsen + innerkreisreal / 2
-        textRect.Y = size - left2ohneinnerellinsen + innerkreisreal / 2
-        AddText(4, canvauser, size, textRect, xgamesettings.GameLook.Name)
-        AddImage(4, canvauser, size, textRect, xgamesettings.GameLook.Name)
+        textRect.X = Left1 + kreisgroesse / 2
+        textRect.Y = top2 + kreisgroesse / 2
+        AddText(1, padcanvas, size, textRect, xgamesettings.GameLook.Name)
+        AddImage(1, padcanvas, size, textRect, xgamesettings.GameLook.Name)
+        textRect.X = size - left2ohneinnerellinsen + kreisgroesse / 2
+        textRect.Y = top2 + kreisgroesse / 2
+        AddText(2, padcanvas, size, textRect, xgamesettings.GameLook.Name)
+        AddImage(2, padcanvas, size, textRect, xgamesettings.GameLook.Name)
+        textRect.X = Left1 + kreisgroesse / 2
+        textRect.Y = size - topohneinnerellinsen + kreisgroesse / 2
+        AddText(3, padcanvas, size, textRect, xgamesettings.GameLook.Name)
+        AddImage(3, padcanvas, size, textRect, xgamesettings.GameLook.Name)
+        textRect.X = size - left2ohneinnerellinsen + kreisgroesse / 2
+        textRect.Y = size - topohneinnerellinsen + kreisgroesse / 2
+        AddText(4, padcanvas, size, textRect, xgamesettings.GameLook.Name)
+        AddImage(4, padcanvas, size, textRect, xgamesettings.GameLook.Name)
 
         myStoryboard1 = New Storyboard()
         myStoryboard2 = New Storyboard()
@@ -1166,7 +1166,7 @@ Partial Public Class ButtonFlaechen
     Private Sub myStoryboard_Completed(ByVal sender As Object, ByVal e As EventArgs)
         RaiseEvent VisuEnd()
     End Sub
-    Public Function IniTialiseButtons(ByVal allsettings As GameFileSettings)
+    Public Function InitialiseButtons(ByVal allsettings As GameFileSettings)
         xgamesettings = allsettings
 
         xcolors = allsettings.GameColors
@@ -1233,7 +1233,7 @@ Partial Public Class ButtonFlaechen
                 Storyboard.SetTargetName(myColorAnimation, "poli1_grad")
                 Storyboard.SetTargetProperty(myColorAnimation, New PropertyPath(GradientStop.ColorProperty))
                 ' Begin(Me) looks up the target names in this control's name scope. The names and
-                ' storyboards exist only after a board has been built, so IniTialiseButtons must
+                ' storyboards exist only after a board has been built, so InitialiseButtons must
                 ' run first.
                 myStoryboard1.Begin(Me)
             Case 1

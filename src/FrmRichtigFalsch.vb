@@ -56,11 +56,11 @@ Public Class FrmRichtigFalsch
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         Try
-            Dim vR As New Rectangle(0, 0, Me.Width, Me.Height)
-            Dim vLinearGradientBrush As New Drawing2D.LinearGradientBrush(vR, GameSettings.HintergrundFarbe_init, GameSettings.HintergrundFarbe_ende, Drawing2D.LinearGradientMode.BackwardDiagonal)
+            Dim rect As New Rectangle(0, 0, Me.Width, Me.Height)
+            Dim brush As New Drawing2D.LinearGradientBrush(rect, GameSettings.HintergrundFarbe_init, GameSettings.HintergrundFarbe_ende, Drawing2D.LinearGradientMode.BackwardDiagonal)
 
-            e.Graphics.FillRectangle(vLinearGradientBrush, vR)
-            vLinearGradientBrush.Dispose()
+            e.Graphics.FillRectangle(brush, rect)
+            brush.Dispose()
         Catch ex As Exception
 
         End Try

@@ -16,7 +16,7 @@ Public Class GameFileSettings
     ''' first GameSet.anzahl sounds) cannot stop the rest. Setting a structure field to Nothing
     ''' resets it to its default values.
     ''' </summary>
-    Public Sub DisposeGAme()
+    Public Sub DisposeGame()
         Try
             mysound1.PlayStop()
             mysound1 = Nothing
@@ -131,12 +131,12 @@ Public Class GameFileSettings
                 MsgBox(filename & " Nicht gefunden")
                 Return False
             End If
-            For Each slane As String In System.IO.File.ReadAllLines(filename, System.Text.Encoding.Default)
-                If slane.Contains("[") Then
-                    xlevel = slane.ToLower.Replace("[", "").Replace("]", "").Trim
+            For Each sline As String In System.IO.File.ReadAllLines(filename, System.Text.Encoding.Default)
+                If sline.Contains("[") Then
+                    xlevel = sline.ToLower.Replace("[", "").Replace("]", "").Trim
                 End If
-                If slane.Contains("=") Then
-                    templine = Split(slane, "=")
+                If sline.Contains("=") Then
+                    templine = Split(sline, "=")
                     Dim key As String = templine(0).Trim.ToLower
                     Dim wert As String = templine(1).Trim
                     Dim ja As Boolean = (wert.ToLower = "true")
@@ -589,7 +589,7 @@ Public Class GameFileSettings
         ''' Keeps AufgabeArray, so the next round replays the same sequence, only with the new
         ''' length and with answers and counters cleared.
         ''' </summary>
-        Public Sub NewRoundKlasssich(ByVal AnzahlDieseRunde As Integer)
+        Public Sub NewRoundKlassisch(ByVal AnzahlDieseRunde As Integer)
 
             AufgabeLaenge = AnzahlDieseRunde
             ReDim AntwortArray(AnzahlDieseRunde)

@@ -46,8 +46,8 @@ Module Helper
                 System.Diagnostics.Process.Start("explorer.exe", System.IO.Path.GetDirectoryName(filename))
             Else
 
-                Dim xx As String = InputBox("Passwort", "Settings öffnen")
-                If xx = Sensoxadminpasswort Then
+                Dim eingabe As String = InputBox("Passwort", "Settings öffnen")
+                If eingabe = Sensoxadminpasswort Then
                     System.Diagnostics.Process.Start(filename)
                     isadmin = True
                 End If

@@ -45,7 +45,7 @@ Partial Class StartGame
         Me.pic_kettevor = New System.Windows.Forms.PictureBox()
         Me.pic_kettezur = New System.Windows.Forms.PictureBox()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
-        Me.pic_repea = New System.Windows.Forms.PictureBox()
+        Me.pic_repeat = New System.Windows.Forms.PictureBox()
         Me.ElementHost1 = New System.Windows.Forms.Integration.ElementHost()
         Me.ButtonFlaechen1 = New ButtonFlaechen()
         Me.Panel1.SuspendLayout()
@@ -57,7 +57,7 @@ Partial Class StartGame
         CType(Me.pic_kettevor, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pic_kettezur, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.pic_repea, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pic_repeat, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'Label1
@@ -154,7 +154,7 @@ Partial Class StartGame
         Me.Panel1.Controls.Add(Me.PictureBox1)
         Me.Panel1.Controls.Add(Me.lbl_currenttime5min)
         Me.Panel1.Controls.Add(Me.lbl_currenttime)
-        Me.Panel1.Controls.Add(Me.pic_repea)
+        Me.Panel1.Controls.Add(Me.pic_repeat)
         Me.Panel1.Location = New System.Drawing.Point(12, 9)
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Size = New System.Drawing.Size(113, 307)
@@ -291,18 +291,18 @@ Partial Class StartGame
         Me.PictureBox1.TabStop = False
         Me.ToolTip1.SetToolTip(Me.PictureBox1, "Zurück zur Auswahl")
         '
-        'pic_repea
+        'pic_repeat
         '
-        Me.pic_repea.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.pic_repea.Image = My.Resources.Resources.customer_service
-        Me.pic_repea.Location = New System.Drawing.Point(3, 47)
-        Me.pic_repea.Name = "pic_repea"
-        Me.pic_repea.Size = New System.Drawing.Size(51, 44)
-        Me.pic_repea.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        Me.pic_repea.TabIndex = 19
-        Me.pic_repea.TabStop = False
-        Me.ToolTip1.SetToolTip(Me.pic_repea, "Nochmal vorspielen")
-        Me.pic_repea.Visible = False
+        Me.pic_repeat.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.pic_repeat.Image = My.Resources.Resources.customer_service
+        Me.pic_repeat.Location = New System.Drawing.Point(3, 47)
+        Me.pic_repeat.Name = "pic_repeat"
+        Me.pic_repeat.Size = New System.Drawing.Size(51, 44)
+        Me.pic_repeat.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.pic_repeat.TabIndex = 19
+        Me.pic_repeat.TabStop = False
+        Me.ToolTip1.SetToolTip(Me.pic_repeat, "Nochmal vorspielen")
+        Me.pic_repeat.Visible = False
         '
         'ElementHost1
         '
@@ -353,7 +353,7 @@ Partial Class StartGame
         CType(Me.pic_kettevor, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pic_kettezur, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.pic_repea, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pic_repeat, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -371,7 +371,7 @@ Partial Class StartGame
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents lbl_currenttime5min As System.Windows.Forms.Label
     Friend WithEvents lbl_currenttime As System.Windows.Forms.Label
-    Friend WithEvents pic_repea As System.Windows.Forms.PictureBox
+    Friend WithEvents pic_repeat As System.Windows.Forms.PictureBox
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip

@@ -9,12 +9,12 @@ Public Class StartGame
 
     Private WithEvents mytimer As New System.Timers.Timer
     Dim GameSettings As GameFileSettings
-    Private SpielKorrektgeladen, WaiTimeAnimationEnd As Boolean
+    Private SpielKorrektgeladen, WaitTimeAnimationEnd As Boolean
     Dim SpielStarten As Boolean = False
     Dim richtigwaere As Drawing.Color = Drawing.Color.White
     Dim PlaysoundInBackground As Integer
     Dim PlaysoundEnd, soundisplaying As Boolean
-    Dim ShowGAme As Boolean = False
+    Dim ShowGame As Boolean = False
     Public inipath As String = ""
 
     ''' <summary>
@@ -24,9 +24,9 @@ Public Class StartGame
     Private Sub mytimer_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs) Handles mytimer.Elapsed
         If PlaysoundInBackground > 0 Then
             soundisplaying = True
-            Dim var As Integer = PlaysoundInBackground
+            Dim nr As Integer = PlaysoundInBackground
             PlaysoundInBackground = 0
-            GameSettings.PlaySound(var)
+            GameSettings.PlaySound(nr)
             PlaysoundEnd = True
             soundisplaying = False
         End If
@@ -57,7 +57,7 @@ Public Class StartGame
             My.Settings.Save()
         End If
         Try
-            GameSettings.DisposeGAme()
+            GameSettings.DisposeGame()
         Catch ex As Exception
         End Try
         Try
@@ -223,7 +223,7 @@ Public Class StartGame
     Private Function SetNextButton()
         ' ImmerKlassisch, set by the mode buttons, makes every game that loads play classic.
         If My.Settings.ImmerKlassisch Then GameSettings.GameSet.bklassisch = True
-        pic_repea.Visible = GameSettings.GameSet.bnochmalerlaubt
+        pic_repeat.Visible = GameSettings.GameSet.bnochmalerlaubt
         If GameSettings.GameSet.bsteigern = True Then
             If GameSettings.GameSet.bklassisch = True Then
                 pic_neuartig.Visible = False
@@ -293,7 +293,7 @@ Public Class StartGame
             Dim laenge As Integer = gs.startanzahl
             If gs.bsteigern Then laenge += GameSettings.Counter_SpieleRichtig
             If gs.bklassisch And GameSettings.AktuellesSpiel.AufgabeArray IsNot Nothing Then
-                GameSettings.AktuellesSpiel.NewRoundKlasssich(laenge)
+                GameSettings.AktuellesSpiel.NewRoundKlassisch(laenge)
             Else
                 GameSettings.AktuellesSpiel = New GameFileSettings.myspiel(laenge, gs.anzahl, gs.bVerbieteDoppel)
             End If
@@ -301,15 +301,15 @@ Public Class StartGame
             ' A game just loaded by a chain button has no sequence to play again yet.
             Exit Sub
         Else
-            GameSettings.AktuellesSpiel.NewRoundKlasssich(GameSettings.AktuellesSpiel.AufgabeLaenge)
+            GameSettings.AktuellesSpiel.NewRoundKlassisch(GameSettings.AktuellesSpiel.AufgabeLaenge)
         End If
-        ShowGAme = True
+        ShowGame = True
         For i As Integer = 1 To GameSettings.AktuellesSpiel.AufgabeLaenge
             GameSettings.AktuellesSpiel.AufgabeAktuelleStelle = i
             Dim nr As Integer = GameSettings.AktuellesSpiel.AufgabeArray(i)
             WPFButton.AnimGifStart(nr)
             If gs.bvideoreize Then
-                WaiTimeAnimationEnd = True
+                WaitTimeAnimationEnd = True
                 WPFButton.DoAnimate(0.3, nr)
             End If
             PlaysoundEnd = False
@@ -317,12 +317,12 @@ Public Class StartGame
             WarteAufEnde()
             WPFButton.AnimGifStop(nr)
             ' Code 99 takes twice the given seconds, so half the pause is passed.
-            WaiTimeAnimationEnd = True
+            WaitTimeAnimationEnd = True
             WPFButton.DoAnimate(Math.Max(gs.ZwischenWarten, gs.stille) / 2000, 99)
             WarteAufEnde()
         Next
         GameSettings.AktuellesSpiel.AntwortAktuelleStelle = 0
-        ShowGAme = False
+        ShowGame = False
     End Sub
 
     ''' <summary>
@@ -330,7 +330,7 @@ Public Class StartGame
     ''' played the queued sound.
     ''' </summary>
     Private Sub WarteAufEnde()
-        Do While WaiTimeAnimationEnd Or Not PlaysoundEnd
+        Do While WaitTimeAnimationEnd Or Not PlaysoundEnd
             Application.DoEvents()
             Thread.Sleep(10)
         Loop
@@ -360,7 +360,7 @@ Public Class StartGame
     End Function
 
     Private Sub InitialiseButtons()
-        WPFButton.IniTialiseButtons(GameSettings)
+        WPFButton.InitialiseButtons(GameSettings)
     End Sub
 
     ''' <summary>
@@ -381,7 +381,7 @@ Public Class StartGame
     End Sub
     Private Sub SensoButton_Click(ByVal buttonnumber As Integer)
         Dim PlaysoundOnClick As Boolean = GameSettings.GameSet.bAntwortPlay
-        Dim var As Integer
+        Dim erwartet As Integer
         Try
             ' The position is advanced before the answer is stored, so it always holds the last
             ' answered index. Example: at position 2 with AufgabeLaenge 3, the click is stored at
@@ -406,8 +406,8 @@ Public Class StartGame
                 Else
                     ' The dark color of the expected button is kept so the dialog in
                     ' ShowRichtigFalsch can show it.
-                    var = CInt(GameSettings.AktuellesSpiel.AufgabeArray(GameSettings.AktuellesSpiel.AntwortAktuelleStelle))
-                    richtigwaere = GameSettings.GameColors.Dunkel(var)
+                    erwartet = GameSettings.AktuellesSpiel.AufgabeArray(GameSettings.AktuellesSpiel.AntwortAktuelleStelle)
+                    richtigwaere = GameSettings.GameColors.Dunkel(erwartet)
                     GameSettings.AktuellesSpiel.Counter_ButtonsFalsch += 1
                     If PlaysoundOnClick Then WPFButton.DoAnimate(0.1, buttonnumber) : PlaysoundInBackground = buttonnumber
                     GameSettings.AktuellesSpiel.AktuellesErgebnis = False
@@ -507,7 +507,7 @@ Public Class StartGame
                         file = Helper.GetStartpath(GameSettings.GameKette.nextsnx, Helper.ErsteStarterPfad)
                         MsgBox("Lade nächstes " & Path.GetFileName(file))
                         Sethandler(False)
-                        GameSettings.DisposeGAme()
+                        GameSettings.DisposeGame()
                         GameSettings = New GameFileSettings(file)
                         stlbl_file.Text = System.IO.Path.GetFileNameWithoutExtension(GameSettings.Thisfilepath)
                     Else
@@ -525,7 +525,7 @@ Public Class StartGame
                     file = Helper.GetStartpath(GameSettings.GameKette.prevsnx, Helper.ErsteStarterPfad)
                     MsgBox("Lade vorheriges " & Path.GetFileName(file))
                     Sethandler(False)
-                    GameSettings.DisposeGAme()
+                    GameSettings.DisposeGame()
                     GameSettings = New GameFileSettings(file)
                     stlbl_file.Text = System.IO.Path.GetFileNameWithoutExtension(GameSettings.Thisfilepath)
                 Else
@@ -561,7 +561,7 @@ Public Class StartGame
                     file = Helper.GetStartpath(GameSettings.GameKette.nextsnx, Helper.ErsteStarterPfad)
                     MsgBox("Lade nächstes " & Path.GetFileName(file))
                     Sethandler(False)
-                    GameSettings.DisposeGAme()
+                    GameSettings.DisposeGame()
                     GameSettings = New GameFileSettings(file)
                     stlbl_file.Text = System.IO.Path.GetFileNameWithoutExtension(GameSettings.Thisfilepath)
                 Else
@@ -575,7 +575,7 @@ Public Class StartGame
                 file = Helper.GetStartpath(GameSettings.GameKette.prevsnx, Helper.ErsteStarterPfad)
                 MsgBox("Lade vorheriges " & Path.GetFileName(file))
                 Sethandler(False)
-                GameSettings.DisposeGAme()
+                GameSettings.DisposeGame()
                 GameSettings = New GameFileSettings(file)
                 stlbl_file.Text = System.IO.Path.GetFileNameWithoutExtension(GameSettings.Thisfilepath)
             Else
@@ -603,10 +603,10 @@ Public Class StartGame
     End Sub
 
     Private Sub Visubeendet()
-        WaiTimeAnimationEnd = False
+        WaitTimeAnimationEnd = False
     End Sub
 
-    Private Sub pic_repea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pic_repea.Click
+    Private Sub pic_repea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pic_repeat.Click
         playgame(False)
     End Sub
 
@@ -615,10 +615,10 @@ Public Class StartGame
     End Sub
 
     ''' <summary>
-    ''' The form only closes while ShowGAme is False.
+    ''' The form only closes while ShowGame is False.
     ''' </summary>
     Private Sub Doend()
-        If Not ShowGAme Then Me.Close()
+        If Not ShowGame Then Me.Close()
     End Sub
 
     ''' <summary>
@@ -651,7 +651,7 @@ Public Class StartGame
             ErgebnissTimer.Interval = CInt(GameSettings.GameSet.StartDelay)
             ErgebnissTimer.Enabled = True
         Else
-            pic_repea.Visible = True
+            pic_repeat.Visible = True
             playgame(False)
         End If
     End Sub
@@ -663,7 +663,7 @@ Public Class StartGame
             ErgebnissTimer.Interval = CInt(GameSettings.GameSet.StartDelay)
             ErgebnissTimer.Enabled = True
         Else
-            pic_repea.Visible = True
+            pic_repeat.Visible = True
             playgame(False)
         End If
     End Sub

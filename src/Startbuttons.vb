@@ -98,8 +98,8 @@ Public Class Startbuttons
             If sp.Length <> 3 Then
                 sp = Split("300#100#Normal", "#")
             End If
-            Dim mysize As Point = New Point(sp(0), sp(1))
-            Me.Location = mysize
+            Dim mypos As Point = New Point(sp(0), sp(1))
+            Me.Location = mypos
             Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
             Select Case sp(2)
                 Case "Normal"

@@ -24,7 +24,7 @@ Public Class StarterFileSettings
         Dim myimage As myimages
         Dim fsini As System.IO.FileStream
         Dim sinir As System.IO.StreamReader
-        Dim slane As String
+        Dim sline As String
         Dim level As Integer
         Dim xlevel As String = ""                 'Level name
 
@@ -56,13 +56,13 @@ Public Class StarterFileSettings
 
             'lese ganze Datei Line by Line
             Do
-                slane = sinir.ReadLine
-                If Not IsNothing(slane) Then
+                sline = sinir.ReadLine
+                If Not IsNothing(sline) Then
                     ' Any line containing "[" starts a new section, and section names are compared
                     ' in lower case.
-                    If slane.Contains("[") Then
+                    If sline.Contains("[") Then
                         'Neuer Level
-                        xlevel = slane.ToLower
+                        xlevel = sline.ToLower
                         xlevel = xlevel.Replace("[", "")
                         xlevel = xlevel.Replace("]", "")
                         ' Val reads leading digits, so "[3]" gives 3 and every section numbered
@@ -72,9 +72,9 @@ Public Class StarterFileSettings
                         If level > 0 Then xlevel = "item"
                     End If
 
-                    If slane.Contains("=") Then
+                    If sline.Contains("=") Then
                         ' Only the text between the first and second "=" is used as the value.
-                        templine = Split(slane, "=")
+                        templine = Split(sline, "=")
                         Select Case xlevel
                             Case "key"
                                 Select Case templine(0).Trim.ToLower
@@ -173,7 +173,7 @@ Public Class StarterFileSettings
                     End If
 
                 End If
-            Loop Until slane Is Nothing
+            Loop Until sline Is Nothing
             sinir.Close()
             fsini.Close()
             Return True

@@ -21,7 +21,7 @@ Public Class GameRoundTests
         Assert.Contains(Enumerable.Range(2, 69), Function(i) doppelt.AufgabeArray(i) = doppelt.AufgabeArray(i - 1))
 
         spiel.Counter_ButtonsRichtig = 3
-        spiel.NewRoundKlasssich(4)
+        spiel.NewRoundKlassisch(4)
         Assert.Equal(folge, spiel.AufgabeArray.Skip(1))
         Assert.Equal(4, spiel.AufgabeLaenge)
         Assert.Equal(5, spiel.AntwortArray.Length)
