@@ -43,7 +43,6 @@ Partial Public Class ButtonFlaechen
     Dim myellipse4 As Ellipse
 
     Private Sub ButtonFlaechen_SizeChanged(ByVal sender As Object, ByVal e As System.Windows.SizeChangedEventArgs) Handles Me.SizeChanged
-        Dim i As Integer = CInt(Me.ActualWidth)
 
     End Sub
     ''' <summary>
@@ -714,7 +713,6 @@ Partial Public Class ButtonFlaechen
     Private Sub createklavier(ByVal size As Integer)
         Dim versatz As Integer
         Dim bWithRandConture As Boolean
-        Dim ausserkreis As Integer
         If hasregisterednames = True Then
             DisposeManual()
         End If
@@ -731,12 +729,10 @@ Partial Public Class ButtonFlaechen
 
 
         Dim breite, tastenbreite As Integer
-        Dim withziffer As Boolean
         breite = size
         ' Example: a board of 400 gives size 390, keys 98 wide and 312 high.
         tastenbreite = CInt(size / 4)
         Dim tastenhoehe As Integer = CInt(size * 0.8)
-        withziffer = False
         Dim mPointCollection As New PointCollection()
         mPointCollection.Add(New Point(50, 50))
         mPointCollection.Add(New Point(50, 0))
@@ -866,7 +862,6 @@ Partial Public Class ButtonFlaechen
         myPolygon2.Name = "poli2"
         myPolygon3.Name = "poli3"
         myPolygon4.Name = "poli4"
-        ausserkreis = breite
         myPolygon1.Margin = New Thickness(0, 0, 3, 3)
         myPolygon2.Margin = New Thickness(0, 0, 3, 3)
         myPolygon3.Margin = New Thickness(0, 0, 3, 3)
@@ -917,7 +912,7 @@ Partial Public Class ButtonFlaechen
 
     End Sub
     Private Sub createtrommel(ByVal size As Integer, ByVal aussenkreise As Integer, ByVal innenkreis As Integer)
-        Dim cannvaswidth, ausserkreis, kreisgroesse As Integer
+        Dim kreisgroesse As Integer
         Dim bWithRandConture As Boolean
 
         If hasregisterednames = True Then
@@ -930,8 +925,6 @@ Partial Public Class ButtonFlaechen
         mygrid.Height = size
         mygrid.VerticalAlignment = Windows.VerticalAlignment.Stretch
         mygrid.HorizontalAlignment = Windows.HorizontalAlignment.Stretch
-
-        ausserkreis = size
 
         ' At 50 percent a pad is half the board, and pads centred on the quarter points just
         ' touch, so the cap keeps them from overlapping. For size 300 and 40 percent each pad is
@@ -1075,14 +1068,13 @@ Partial Public Class ButtonFlaechen
         myellipse3.Name = "poli3"
         myellipse4.Name = "poli4"
 
-        cannvaswidth = ausserkreis
         myellipse1.Margin = New Thickness(0, 0, 3, 3)
         myellipse2.Margin = New Thickness(0, 0, 3, 3)
         myellipse3.Margin = New Thickness(0, 0, 3, 3)
         myellipse4.Margin = New Thickness(0, 0, 3, 3)
 
         Dim padcanvas As New Canvas
-        Dim Left1, Top1, left2ohneinnerellinsen, top2 As Integer
+        Dim Left1, left2ohneinnerellinsen, top2 As Integer
 
         ' Pad centres sit at a quarter and three quarters of the board on each axis. For size 300
         ' and pads of 120 the left pads start at 15 and the right pads at 165.
@@ -1218,7 +1210,6 @@ Partial Public Class ButtonFlaechen
             ' changes on screen, but storyboard 1 still completes after 2 × speed seconds and
             ' raises VisuEnd, so the caller gets a timed pause.
             Case 99
-                tempcolor = Color.FromArgb(xcolors.hell(1).A, xcolors.hell(1).R, xcolors.hell(1).G, xcolors.hell(1).B)
                 ' From is White, the base colour of the animated stop. With AutoReverse the
                 ' animation ends and holds at White again, so the button looks as it was drawn.
                 myColorAnimation.From = Colors.White

@@ -1,5 +1,3 @@
-Imports System.Drawing.Text
-
 ''' <summary>
 ''' GameSettings, and richtigwäre for a wrong answer, must be assigned before the form is shown,
 ''' because Load reads them.

@@ -1,5 +1,3 @@
-Imports System.Drawing.Text
-Imports System.Drawing
 Public Class GameFileSettings
 
     Public mysound1 As PlaySound

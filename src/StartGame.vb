@@ -1,8 +1,6 @@
-Imports System
 Imports System.IO
 Imports System.Threading
 Imports System.Drawing.Drawing2D
-Imports System.Drawing
 Imports System.Timers
 
 Public Class StartGame
@@ -75,10 +73,8 @@ Public Class StartGame
     ''' Nothing for a bare root, which would fail at EndsWith.
     ''' </summary>
     Private Sub StartGame_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim file As String = "fr900.snx"
-        Dim pfad As String = ""
-        pfad = System.IO.Path.GetDirectoryName(inipath)
-        file = System.IO.Path.GetFileName(inipath)
+        Dim pfad As String = System.IO.Path.GetDirectoryName(inipath)
+        Dim file As String = System.IO.Path.GetFileName(inipath)
         ' A root folder such as C:\ keeps its trailing backslash; it is removed so the folder is
         ' passed without one.
         If pfad.EndsWith("\") Then pfad = pfad.Remove(pfad.Length - 1, 1)
@@ -122,11 +118,8 @@ Public Class StartGame
             If GameSettings.GameSet.bfullscreen Then
                 Dim pos As Point = New Point(0, 0)
                 Dim pri As System.Drawing.Rectangle = Screen.PrimaryScreen.Bounds
-                Dim x1 As Integer = pri.Width
-                pri = Screen.PrimaryScreen.Bounds
-                Dim x2 As Integer = pri.Height
                 Me.Location = pos
-                Me.Size = New Size(x1, x2)
+                Me.Size = New Size(pri.Width, pri.Height)
             Else
                 Dim pos As Point = New Point(CInt(arr(0)), CInt(arr(1)))
                 Me.Location = pos
@@ -458,7 +451,6 @@ Public Class StartGame
             GameSettings.AktuellesSpiel.Counter_ButtonsFalsch = GameSettings.AktuellesSpiel.Counter_ButtonsFalsch
             Dim bwiederholeBeifalsch As Boolean = GameSettings.GameSet.bwiederholeBeifalsch
             Dim bclever As Boolean = GameSettings.GameSet.bclever
-            Dim bshowrichtig As Boolean = GameSettings.GameSet.bshowrichtig
             Dim bshowfalsch As Boolean = GameSettings.GameSet.bshowfalsch
             If bshowfalsch Then
                 ShowRichtigFalsch(False)
@@ -486,7 +478,6 @@ Public Class StartGame
     ''' and a non-empty prevsnx, because Kette(False) does not check for an empty name.
     ''' </summary>
     Private Sub LoadGameKette(ByVal Naechstes As Boolean)
-        Dim file As String = ""
         If Naechstes Then
             If GameSettings.Counter_SpieleRichtig >= GameSettings.GameKette.AnzSiege Then
                 Kette(True)

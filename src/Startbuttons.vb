@@ -1,7 +1,4 @@
-Imports System.Drawing
-
 Imports SensoX.StarterFileSettings
-Imports System.Windows.Forms
 
 Public Class Startbuttons
 
@@ -157,12 +154,12 @@ Public Class Startbuttons
             Try
                 Dim o As myimages = StarterSettings.Logos.Item(i)
                 If o.d_name.Trim <> "" Then
-                    Dim t As String = StarterSettings.GetItempath((StarterSettings.Logos.Item(i).d_name))
+                    Dim t As String = StarterSettings.GetItempath(StarterSettings.Logos.Item(i).d_name)
                     If System.IO.File.Exists(t) Then
                         Dim p As New PictureBox
                         p.SizeMode = PictureBoxSizeMode.StretchImage
-                        p.Location = (StarterSettings.Logos.Item(i).d_pos1)
-                        p.Size = (StarterSettings.Logos.Item(i).d_size1)
+                        p.Location = StarterSettings.Logos.Item(i).d_pos1
+                        p.Size = StarterSettings.Logos.Item(i).d_size1
                         p.BackColor = Color.Transparent
                         p.Image = Image.FromFile(t)
                         Me.Controls.Add(p)
@@ -207,7 +204,6 @@ Public Class Startbuttons
             mysound.PlayStop()
         Catch ex As Exception
         End Try
-        Dim date1 As DateTime = New System.DateTime(2012, 10, 1)
         Dim mybutton As Button = CType(sender, Button)
         ' A button with an empty path closes this window.
         If mybutton.Tag.ToString.Trim = "" Then

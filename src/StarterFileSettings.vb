@@ -1,6 +1,4 @@
-Imports System.Drawing
 Imports System.IO
-Imports System.Runtime.InteropServices
 
 ''' <summary>
 ''' Holds the settings read from the launcher's configuration file. Entry paths are resolved against
@@ -338,7 +336,7 @@ Public Class StarterFileSettings
         End Sub
     End Structure
 
-    Partial Public Structure myimages
+    Public Structure myimages
         Public d_name As String
         Public d_pos1 As Point
         Public d_size1 As Size
