@@ -597,7 +597,7 @@ Public Class StartGame
         WaitTimeAnimationEnd = False
     End Sub
 
-    Private Sub pic_repea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pic_repeat.Click
+    Private Sub pic_repeat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pic_repeat.Click
         playgame(False)
     End Sub
 
