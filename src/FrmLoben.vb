@@ -46,6 +46,7 @@ Public Class FrmLoben
             Dim rect As New Rectangle(0, 0, Me.Width, Me.Height)
             Dim brush As New Drawing2D.LinearGradientBrush(rect, GameSettings.HintergrundFarbe_init, GameSettings.HintergrundFarbe_ende, Drawing2D.LinearGradientMode.BackwardDiagonal)
             e.Graphics.FillRectangle(brush, rect)
+            brush.Dispose()
         Catch ex As Exception
         End Try
     End Sub
